@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
-using Microsoft.VisualBasic.CompilerServices;
 using Microsoft.Win32;
 using Xunit;
 
@@ -12,10 +11,8 @@ namespace FireCode2004
 	{
 		private const string Root = @"SOFTWARE\Valbefen\FireCode2004";
 
-		/// <summary>
-		/// Runs act while a timer notes each window that shows, answers each box with the button
-		/// named answer and closes the main window.
-		/// </summary>
+		// Runs act while a timer notes each window that shows, answers each box with the button
+		// named answer and closes the main window.
 		private static List<string> Watch(Action act, string answer)
 		{
 			List<string> seen = new List<string>();
@@ -78,7 +75,7 @@ namespace FireCode2004
 			foreach (string answer in new[] { "Yes", "No" })
 			{
 				Watch(tools.DropDownItems[0].PerformClick, answer);
-				Assert.Equal(answer == "Yes", Conversions.ToBoolean(Registry.CurrentUser.OpenSubKey(Root + @"\Options").GetValue("Splash")));
+				Assert.Equal(answer == "Yes", Convert.ToBoolean(Registry.CurrentUser.OpenSubKey(Root + @"\Options").GetValue("Splash")));
 			}
 		}
 	}
