@@ -28,6 +28,7 @@ namespace FireCode2004
 					Interaction.MsgBox("FireCode 2004 has not been customized to your own preferences." + " Trace 'Valbefen Guide.exe' and run it. It will help you to complete installation." + "\r\r" + "NOTE: 'Valbefen Guide.exe' should be located to the same location with 'FireCode 2004.exe'." + " " + "Alternatively it can be found to StartMenu/ All Programs/ Valbefen/ Valbefen Guide.", (MsgBoxStyle)16, "Installation Incomplete");
 					return;
 				}
+				ControlCheck.Close();
 			}
 			catch (Exception exc)
 			{
@@ -44,10 +45,12 @@ namespace FireCode2004
 				Microsoft.Win32.RegistryKey keySplash = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(@"SOFTWARE\Valbefen\FireCode2004\Options");
 				if (Conversions.ToBoolean(keySplash.GetValue("Splash", false)))
 				{
+					keySplash.Close();
 					Application.Run(tra);
 				}
 				else
 				{
+					keySplash.Close();
 					Application.Run(tro);
 				}
 			}

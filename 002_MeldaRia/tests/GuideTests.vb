@@ -43,9 +43,11 @@ Public Class GuideTests
     End Sub
 
     <Fact>
-    Public Sub OtherFlagEndsSilently()
+    Public Sub UnfinishedFlagOpensTheGuide()
         SetRegKeyInt(Root & "\Other", "InstllCompltd", 0)
-        Assert.Empty(Watch(AddressOf modStart.Main))
+        ' A window closed in another test is disposed: give Main a new guide.
+        GetType(modStart).GetField("tri", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, New Form1)
+        Assert.Equal({"Valbefen Guide"}, Watch(AddressOf modStart.Main, "Finish"))
     End Sub
 
     <Fact>
