@@ -10,8 +10,8 @@ namespace FireCode2004
 		/// <summary>
 		/// Both forms are built before Main runs, even when setup is unfinished.
 		/// </summary>
-		private static frmSplash tra = new frmSplash();
-		private static frmMain tro = new frmMain();
+		private static frmSplash splash = new frmSplash();
+		private static frmMain mainForm = new frmMain();
 
 		[STAThread()]
 		public static void Main()
@@ -25,16 +25,14 @@ namespace FireCode2004
 				// unfinished setup.
 				if (Convert.ToInt32(ControlCheck.GetValue("InstllCompltd", 0)) == 0)
 				{
-					Interaction.MsgBox("FireCode 2004 has not been customized to your own preferences." + " Trace 'Valbefen Guide.exe' and run it. It will help you to complete installation." + "\r\r" + "NOTE: 'Valbefen Guide.exe' should be located to the same location with 'FireCode 2004.exe'." + " " + "Alternatively it can be found to StartMenu/ All Programs/ Valbefen/ Valbefen Guide.", (MsgBoxStyle)16, "Installation Incomplete");
+					Interaction.MsgBox("FireCode 2004 has not been customized to your own preferences." + " Trace 'Valbefen Guide.exe' and run it. It will help you to complete installation." + "\r\r" + "NOTE: 'Valbefen Guide.exe' should be located to the same location with 'FireCode 2004.exe'." + " " + "Alternatively it can be found to StartMenu/ All Programs/ Valbefen/ Valbefen Guide.", MsgBoxStyle.Critical, "Installation Incomplete");
 					return;
 				}
 				ControlCheck.Close();
 			}
-			catch (Exception exc)
+			catch (Exception)
 			{
-				ProjectData.SetProjectError(exc);
-				Interaction.MsgBox("FireCode 2004 has not been customized to your own preferences." + " Trace 'Valbefen Guide.exe' and run it. It will help you to complete installation." + "\r\r" + "NOTE: 'Valbefen Guide.exe' should be located to the same location with 'FireCode 2004.exe'.", (MsgBoxStyle)16, "Installation Incomplete");
-				ProjectData.ClearProjectError();
+				Interaction.MsgBox("FireCode 2004 has not been customized to your own preferences." + " Trace 'Valbefen Guide.exe' and run it. It will help you to complete installation." + "\r\r" + "NOTE: 'Valbefen Guide.exe' should be located to the same location with 'FireCode 2004.exe'.", MsgBoxStyle.Critical, "Installation Incomplete");
 				return;
 			}
 			try
@@ -46,22 +44,20 @@ namespace FireCode2004
 				if (Conversions.ToBoolean(keySplash.GetValue("Splash", false)))
 				{
 					keySplash.Close();
-					Application.Run(tra);
+					Application.Run(splash);
 				}
 				else
 				{
 					keySplash.Close();
-					Application.Run(tro);
+					Application.Run(mainForm);
 				}
 			}
-			catch (Exception exc2)
+			catch (Exception)
 			{
-				ProjectData.SetProjectError(exc2);
-				Interaction.MsgBox("Registry Key values have been somehow deleted." + "\r\r" + "NOTE: Once the main form is visible go to menu and select Tools/ Options.", (MsgBoxStyle)16, "Alert");
+				Interaction.MsgBox("Registry Key values have been somehow deleted." + "\r\r" + "NOTE: Once the main form is visible go to menu and select Tools/ Options.", MsgBoxStyle.Critical, "Alert");
 				// Any exception escaping Application.Run above also lands here, so the main form
 				// can start after a failed splash.
-				Application.Run(tro);
-				ProjectData.ClearProjectError();
+				Application.Run(mainForm);
 			}
 		}
 	}
