@@ -17,7 +17,7 @@ Module FileManager
                 Success = True
             Catch
                 Dim msgResult As MsgBoxResult
-                msgResult = MsgBox("Could not find image folder", 53, "Error during image load")
+                msgResult = MsgBox("Could not find image folder", MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, "Error during image load")
                 If msgResult = MsgBoxResult.Retry Then
                     Success = False
                 Else
@@ -40,7 +40,7 @@ Module FileManager
                 Success = True
             Catch
                 Dim msgResult As MsgBoxResult
-                msgResult = MsgBox("Could not find image folder", 53, "Error during image load")
+                msgResult = MsgBox("Could not find image folder", MsgBoxStyle.RetryCancel + MsgBoxStyle.Exclamation, "Error during image load")
                 If msgResult = MsgBoxResult.Retry Then
                     Success = False
                 Else

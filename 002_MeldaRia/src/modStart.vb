@@ -1,26 +1,26 @@
 Module modStart
-    Dim tri As New Form1
-    Dim tra As New frmUninstall
+    Dim guide As New Form1
+    Dim uninstall As New frmUninstall
     <STAThread()> _
     Sub Main()
         Try
-            Dim Hop As Microsoft.Win32.RegistryKey
-            Hop = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Valbefen\FireCode2004\Other")
-            ' A missing key leaves Hop as Nothing, so GetValue throws and Catch opens the guide;
+            Dim keyOther As Microsoft.Win32.RegistryKey
+            keyOther = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Valbefen\FireCode2004\Other")
+            ' A missing key leaves keyOther as Nothing, so GetValue throws and Catch opens the guide;
             ' any flag other than 1 opens it too.
-            If CInt(Hop.GetValue("InstllCompltd", 0)) = 1 Then
-                Hop.Close()
+            If CInt(keyOther.GetValue("InstllCompltd", 0)) = 1 Then
+                keyOther.Close()
                 MsgBox("FireCode 2004 is already installed and fixed to your own preferences.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "Alert")
-                System.Windows.Forms.Application.Run(tra)
+                System.Windows.Forms.Application.Run(uninstall)
             Else
-                Hop.Close()
+                keyOther.Close()
                 System.Windows.Forms.Application.EnableVisualStyles()
-                System.Windows.Forms.Application.Run(tri)
+                System.Windows.Forms.Application.Run(guide)
             End If
 
         Catch ex1 As Exception
             System.Windows.Forms.Application.EnableVisualStyles()
-            System.Windows.Forms.Application.Run(tri)
+            System.Windows.Forms.Application.Run(guide)
         End Try
     End Sub
 End Module

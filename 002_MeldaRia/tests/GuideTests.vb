@@ -46,7 +46,7 @@ Public Class GuideTests
     Public Sub UnfinishedFlagOpensTheGuide()
         SetRegKeyInt(Root & "\Other", "InstllCompltd", 0)
         ' A window closed in another test is disposed: give Main a new guide.
-        GetType(modStart).GetField("tri", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, New Form1)
+        GetType(modStart).GetField("guide", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, New Form1)
         Assert.Equal({"Valbefen Guide"}, Watch(AddressOf modStart.Main, "Finish"))
     End Sub
 
